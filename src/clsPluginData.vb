@@ -1,5 +1,3 @@
-Imports System.Xml.Serialization
-
 ' What the plug-in keeps in the transaction header's Catering extra data.
 Public Class clsPluginData
     Public Property PersonCount As Integer
@@ -8,14 +6,11 @@ Public Class clsPluginData
     Public Property OtherDetails As New clsOtherDetails
 
     Public Function Serialize() As String
-        Dim sw As New IO.StringWriter
-        Dim xs As New XmlSerializer(GetType(clsPluginData))
-        xs.Serialize(sw, Me)
-        Return sw.ToString
+        Return ToXML(Me)
     End Function
 
     Public Shared Function Deserialize(strXML As String) As clsPluginData
-        Return CType(New XmlSerializer(GetType(clsPluginData)).Deserialize(New IO.StringReader(strXML)), clsPluginData)
+        Return FromXML(Of clsPluginData)(strXML)
     End Function
 End Class
 
