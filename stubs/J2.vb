@@ -17,7 +17,6 @@ Namespace J2
 
         Public Sub New()
             BorderStyle = BorderStyle.FixedSingle
-            Cursor = Cursors.Hand
         End Sub
 
         Public Property ImageResource As J2Resources.enumImages
@@ -66,16 +65,11 @@ Namespace J2
 
     Public Class frmHTMLNote
         Inherits frmDialog
-        Public ReadOnly J2HtmlEditor1 As J2HtmlEditor
+        Public ReadOnly J2HtmlEditor1 As J2HtmlEditor = DirectCast(Controls(0), J2HtmlEditor)
         Private ReadOnly txtSubject As New TextBox With {.Dock = DockStyle.Top}
 
         Public Sub New()
-            Me.New(New J2HtmlEditor)
-        End Sub
-
-        Private Sub New(oEditor As J2HtmlEditor)
-            MyBase.New(oEditor)
-            J2HtmlEditor1 = oEditor
+            MyBase.New(New J2HtmlEditor)
             Controls.Add(txtSubject)
         End Sub
 
