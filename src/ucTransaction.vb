@@ -241,7 +241,9 @@ Public Class ucTransaction
                 _oPluginData = clsPluginData.Deserialize(oData.ToString)
             End If
         Catch ex As Exception
-            _oPluginData = New clsPluginData
+            ' Unreadable data is not replaced, so no later save writes over it.
+            J2.J2Logs.modLog.LogError(ex)
+            Throw
         End Try
 
     End Sub
@@ -307,15 +309,17 @@ Public Class ucTransaction
     Private Function EditTransactionNote(ByVal strHTML As String) As String
         Dim strRet As String = Nothing
         Try
-            With New J2.frmHTMLNote
-                .J2HtmlEditor1.InnerHtml = strHTML
-                .SubjectVisible(False)
-                Select Case .ShowDialog(Me)
-                    Case System.Windows.Forms.DialogResult.OK
-                        strRet = .J2HtmlEditor1.DocumentHtml
-                End Select
+            Using fNote As New J2.frmHTMLNote
+                With fNote
+                    .J2HtmlEditor1.InnerHtml = strHTML
+                    .SubjectVisible(False)
+                    Select Case .ShowDialog(Me)
+                        Case System.Windows.Forms.DialogResult.OK
+                            strRet = .J2HtmlEditor1.DocumentHtml
+                    End Select
 
-            End With
+                End With
+            End Using
         Catch ex As Exception
             J2.J2Logs.modLog.LogError(ex)
             J2.J2Dialogue.modDialogues.ErrorMsg(("Application {0} captured an exception while" & Environment.NewLine & "editing a Transaction Note!").FormatWith(Project_Public.oApp.AppName))
