@@ -24,7 +24,6 @@ Public Class ucTransaction
 
             flpPricePerPerson.Controls.Clear()
 
-            Dim intFilters As Integer = _Settings.FiltersValuesToShow
             ' Only bits 0 to 14 are checked. Each set bit adds one panel, with FilterFlag set to
             ' the bit index. For example, FiltersValuesToShow = 5 gives panels for filters 0 and
             ' 2.
