@@ -264,10 +264,10 @@ Public Class ucTransaction
                     ' The mask 2^FilterFlag tests the same bit that selected this panel. Lines
                     ' without an item object are skipped. For example, FilterFlag 3 gives mask 8,
                     ' and subtotals of 100 and 50 over 4 persons give 37.5.
-                    Dim oCol As Decimal = _oTransaction.TransactionLines.
+                    Dim decTotal As Decimal = _oTransaction.TransactionLines.
                         Where(Function(o) o.ItemObject IsNot Nothing AndAlso
                               (o.ItemObject.ItmFilters And CLng(Math.Pow(2, ppp.FilterFlag))) > 0).Select(Function(o) o.SubTotal).Sum
-                    .Text = CStr(J2.Numeric_Extensions.NumRound(oCol / spnPersons.Value, 2))
+                    .Text = CStr(J2.Numeric_Extensions.NumRound(decTotal / spnPersons.Value, 2))
                     ' The stored price is read back from the rounded display text, so it always
                     ' has at most two decimals.
                     _oPluginData.FiltersPricePerPersion.Add(New clsPricePerPerson With {.Filter = CByte(ppp.FilterFlag), .Price = CDec(ppp.Text)})
